@@ -75,7 +75,7 @@ Public Class Proveedor
 
                 ' Fill runs the INSERT through SelectCommand. It returns no rows, so dt stays
                 ' empty, and the adapter opens and closes the connection itself.
-                Dim da As New SqlClient.SqlDataAdapter(SQL, "Data Source=dbserver.example;Initial Catalog=Desarrollo_FuerzadeVenta;User ID=<db_user>;Password=<db_password>")
+                Dim da As New SqlClient.SqlDataAdapter(SQL, ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
                 da.SelectCommand.Parameters.AddWithValue("@nombreProv", str_proveedor)
                 da.SelectCommand.Parameters.AddWithValue("@tipo", str_tipo)
                 da.SelectCommand.Parameters.AddWithValue("@rif", str_rif)
@@ -151,7 +151,7 @@ Public Class Proveedor
             SQL = "select * from dbo.Fv_ServQv_Proveedor where (str_rif = @rif or str_nit = @nit) and bit_status = 1"
         End If
 
-        Dim da As New SqlClient.SqlDataAdapter(SQL, "Data Source=dbserver.example;Initial Catalog=Desarrollo_FuerzadeVenta;User ID=<db_user>;Password=<db_password>")
+        Dim da As New SqlClient.SqlDataAdapter(SQL, ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
         da.SelectCommand.Parameters.AddWithValue("@rif", str_rif)
         da.SelectCommand.Parameters.AddWithValue("@nit", str_nit)
         Dim dt As New DataTable
@@ -184,7 +184,7 @@ Public Class Proveedor
 
         SQL = "select * from dbo.Fv_ServQv_Proveedor where bit_status = 1"
 
-        Dim da As New SqlClient.SqlDataAdapter(SQL, "Data Source=dbserver.example;Initial Catalog=Desarrollo_FuerzadeVenta;User ID=<db_user>;Password=<db_password>")
+        Dim da As New SqlClient.SqlDataAdapter(SQL, ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
         Dim dt As New DataTable
 
         Try

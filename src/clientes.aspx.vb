@@ -26,7 +26,7 @@ Public Class clientes
         Dim strsql As String = Nothing
         ' Only active customers (bit_status = 1) are listed.
         strsql = "select * from dbo.Fv_ServQv_Cliente where bit_status = 1"
-        Dim da As New SqlDataAdapter(strsql, "Data Source=dbserver.example;Initial Catalog=Desarrollo_FuerzadeVenta;User ID=<db_user>;Password=<db_password>")
+        Dim da As New SqlDataAdapter(strsql, ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
         Dim dt As New DataTable()
 
         Try
@@ -107,7 +107,7 @@ Public Class clientes
         Else
             ' New rows are inserted with bit_status = 1, so they show in the active list at once.
             strsql = "insert into dbo.Fv_ServQv_Cliente(str_nombreCliente,str_tipo,str_rif,str_nit,str_dni,str_direccion,str_telefono_1,str_telefono_2,str_correo_1,str_observacion,str_reg,dt_reg,bit_status,str_contacto_1)values(@nombre,@tipo,@rif,@nit,@dni,@direccion,@tlf1,@tlf2,@correo,@observ,@reg,@fecha," & 1 & ",@contac )"
-            Dim da As New SqlDataAdapter(strsql, "Data Source=dbserver.example;Initial Catalog=Desarrollo_FuerzadeVenta;User ID=<db_user>;Password=<db_password>")
+            Dim da As New SqlDataAdapter(strsql, ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
             da.SelectCommand.Parameters.AddWithValue("@nombre", cli_nombre)
             da.SelectCommand.Parameters.AddWithValue("@tipo", cli_tipo)
             da.SelectCommand.Parameters.AddWithValue("@rif", If(cli_rif, String.Empty))
@@ -171,7 +171,7 @@ Public Class clientes
             valor = newCli_dni
         End If
 
-        Dim da As New SqlDataAdapter(strsql, "Data Source=dbserver.example;Initial Catalog=Desarrollo_FuerzadeVenta;User ID=<db_user>;Password=<db_password>")
+        Dim da As New SqlDataAdapter(strsql, ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
         da.SelectCommand.Parameters.AddWithValue("@valor", valor)
         Dim dt As New DataTable()
 

@@ -9,7 +9,9 @@ Public Class ctr_header
     Inherits System.Web.UI.UserControl
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-
+        sp_userAID.InnerText = Session("user_nombre")
+        sp_userBID.InnerText = Session("user_nombre")
+        sp_useremailID.InnerText = Session("user_correo")
     End Sub
 
     Private Sub btnsalirID_ServerClick(sender As Object, e As EventArgs) Handles btnsalirID.ServerClick

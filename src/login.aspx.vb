@@ -22,7 +22,7 @@ Partial Public Class login
         Dim strQueryExec As String = Nothing
 
         strQueryExec = "select int_cedula,str_nombre,str_clave,int_rol,bit_status,str_correo from Maestro_Seguridad.dbo.Maestro_Usuarios where bit_status = 1 and int_cedula = @cedula and str_clave = @clave"
-        Dim strdngverifyCedula As SqlDataAdapter = New SqlDataAdapter(strQueryExec, "Data Source=dbserver.example;Initial Catalog=Desarrollo_FuerzadeVenta;User ID=<usuario>;Password=<clave>")
+        Dim strdngverifyCedula As SqlDataAdapter = New SqlDataAdapter(strQueryExec, ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
         strdngverifyCedula.SelectCommand.Parameters.AddWithValue("@cedula", inpcedulaID.Value)
         strdngverifyCedula.SelectCommand.Parameters.AddWithValue("@clave", inppassID.Value)
         Dim dtstrdngverifyCedula As DataTable = New DataTable()
@@ -31,6 +31,11 @@ Partial Public Class login
             If dtstrdngverifyCedula.Rows.Count > 0 Then
                 strNombreUser = dtstrdngverifyCedula.Rows(0).Item(1).ToString
                 strCorreoUser = dtstrdngverifyCedula.Rows(0).Item(5).ToString
+                ' int_rol 2 is a customer-portal user, whose Dni is the cedula typed.
+                If dtstrdngverifyCedula.Rows(0).Item(3) = 2 Then
+                    LoginCliente(strNombreUser)
+                    Exit Sub
+                End If
 
                 Session.Add("bitLogin", True)
                 Session.Add("User_CI", inpcedulaID.Value.ToString)
@@ -47,6 +52,22 @@ Partial Public Class login
             lbl_errorID.Text = "Error. Contacte al administrador del sistema."
         End Try
 
+    End Sub
+
+    Private Sub LoginCliente(ByVal strNombreUser As String)
+        Dim strdngCliente As SqlDataAdapter = New SqlDataAdapter("select id_cliente from dbo.Fv_ServQv_Cliente where bit_status = 1 and str_dni = @dni", ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
+        strdngCliente.SelectCommand.Parameters.AddWithValue("@dni", inpcedulaID.Value)
+        Dim dtCliente As DataTable = New DataTable()
+        strdngCliente.Fill(dtCliente)
+        If dtCliente.Rows.Count > 0 Then
+            Session.Add("bitLogin_clnt", True)
+            Session.Add("user_idCliente_clnt", dtCliente.Rows(0).Item(0))
+            Session.Add("user_nombre_clnt", strNombreUser)
+            Response.Redirect("clnt/dashbordclnt.aspx")
+        Else
+            dv_errorID.Visible = True
+            lbl_errorID.Text = "El usuario no está registrado."
+        End If
     End Sub
 
 End Class

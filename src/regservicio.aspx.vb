@@ -27,7 +27,7 @@ Public Class regservicio
         Dim sqlQuery As String = Nothing
         sqlQuery = "select * from dbo.Fv_ServQv_ServiciosxCliente where bit_status = 1"
 
-        Dim adapter As SqlDataAdapter = New SqlDataAdapter(sqlQuery, "Data Source=dbserver.example;Initial Catalog=Desarrollo_FuerzadeVenta;User ID=<db_user>;Password=<db_password>")
+        Dim adapter As SqlDataAdapter = New SqlDataAdapter(sqlQuery, ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
         Dim dtConfig As DataTable = New DataTable()
         Try
             adapter.Fill(dtConfig)
@@ -50,7 +50,7 @@ Public Class regservicio
         Dim sqlQuery As String = Nothing
         sqlQuery = "select id_proveedor,str_nombreProv from dbo.Fv_ServQv_Proveedor where bit_status = 1"
 
-        Dim adapter As SqlDataAdapter = New SqlDataAdapter(sqlQuery, "Data Source=dbserver.example;Initial Catalog=Desarrollo_FuerzadeVenta;User ID=<db_user>;Password=<db_password>")
+        Dim adapter As SqlDataAdapter = New SqlDataAdapter(sqlQuery, ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
         Dim dtConfig As DataTable = New DataTable()
         Try
             adapter.Fill(dtConfig)
@@ -78,7 +78,7 @@ Public Class regservicio
         Dim sqlQuery As String = Nothing
         sqlQuery = "select id_cliente,str_nombreCliente from dbo.Fv_ServQv_Cliente where bit_status = 1"
 
-        Dim adapter As SqlDataAdapter = New SqlDataAdapter(sqlQuery, "Data Source=dbserver.example;Initial Catalog=Desarrollo_FuerzadeVenta;User ID=<db_user>;Password=<db_password>")
+        Dim adapter As SqlDataAdapter = New SqlDataAdapter(sqlQuery, ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
         Dim dtConfig As DataTable = New DataTable()
         Try
             adapter.Fill(dtConfig)
@@ -107,7 +107,7 @@ Public Class regservicio
         Dim precio As Decimal = 0
 
         sqlQuery = "select * from dbo.Fv_ServQv_Servicios where bit_status = 1 and id_proveedor = @id_proveedor"
-        Dim adapter As SqlDataAdapter = New SqlDataAdapter(sqlQuery, "Data Source=dbserver.example;Initial Catalog=Desarrollo_FuerzadeVenta;User ID=<db_user>;Password=<db_password>")
+        Dim adapter As SqlDataAdapter = New SqlDataAdapter(sqlQuery, ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
         adapter.SelectCommand.Parameters.AddWithValue("@id_proveedor", If(lstProveedorID.SelectedValue, String.Empty))
         Dim dtConfig As DataTable = New DataTable()
         Try
@@ -137,7 +137,8 @@ Public Class regservicio
     End Sub
 
     Private Sub lstProveedorID_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstProveedorID.SelectedIndexChanged
-
+        ' Mono's DropDownList raises only SelectedIndexChanged, not TextChanged, on a new selection.
+        ListServiciosQv()
     End Sub
 
     Private Sub lstServicioID_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lstServicioID.SelectedIndexChanged
@@ -145,7 +146,7 @@ Public Class regservicio
         Dim cantidad As Integer = 0
         Dim precio As Decimal = 0
         sqlQuery = "select * from dbo.Fv_ServQv_Servicios where bit_status = 1 and id_servicio = @id_servicio"
-        Dim adapter As SqlDataAdapter = New SqlDataAdapter(sqlQuery, "Data Source=dbserver.example;Initial Catalog=Desarrollo_FuerzadeVenta;User ID=<db_user>;Password=<db_password>")
+        Dim adapter As SqlDataAdapter = New SqlDataAdapter(sqlQuery, ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
         adapter.SelectCommand.Parameters.AddWithValue("@id_servicio", If(lstServicioID.SelectedValue, String.Empty))
         Dim dtConfig As DataTable = New DataTable()
         Try
@@ -186,7 +187,7 @@ Public Class regservicio
         Dim sqlQuery As String = Nothing
         Dim sqlQueryUpdate As String = Nothing
         sqlQuery = "select * from dbo.Fv_ServQv_Servicios where bit_status = 1 and id_servicio = @id_servicio"
-        Dim adapter As SqlDataAdapter = New SqlDataAdapter(sqlQuery, "Data Source=dbserver.example;Initial Catalog=Desarrollo_FuerzadeVenta;User ID=<db_user>;Password=<db_password>")
+        Dim adapter As SqlDataAdapter = New SqlDataAdapter(sqlQuery, ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
         adapter.SelectCommand.Parameters.AddWithValue("@id_servicio", If(lstServicioID.SelectedValue, String.Empty))
         Dim dtConfig As DataTable = New DataTable()
         Try
@@ -225,7 +226,7 @@ Public Class regservicio
                     "set int_restante = @restante" &
                     " where id_servicio = @id_servicio"
 
-                Dim adapterUpdate As SqlDataAdapter = New SqlDataAdapter(sqlQueryUpdate, "Data Source=dbserver.example;Initial Catalog=Desarrollo_FuerzadeVenta;User ID=<db_user>;Password=<db_password>")
+                Dim adapterUpdate As SqlDataAdapter = New SqlDataAdapter(sqlQueryUpdate, ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
                 adapterUpdate.SelectCommand.Parameters.AddWithValue("@id_servicio", servicioID)
                 adapterUpdate.SelectCommand.Parameters.AddWithValue("@id_cliente", clienteID)
                 adapterUpdate.SelectCommand.Parameters.AddWithValue("@cantidad", cantidad)

@@ -27,7 +27,7 @@ Public Class servicios
         CadSqlProveedor = "select id_proveedor, str_nombreProv from dbo.Fv_ServQv_Proveedor where bit_status = 1"
 
         'instancia a la clase de coneccion
-        Dim adp As New SqlDataAdapter(CadSqlProveedor, "Data Source=dbserver.example;Initial Catalog=Desarrollo_FuerzadeVenta;User ID=<usuario>;Password=<contraseña>")
+        Dim adp As New SqlDataAdapter(CadSqlProveedor, ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
 
         Dim DataTableProveedores As New DataTable()
         Try
@@ -58,7 +58,7 @@ Public Class servicios
 
 
         'instancia a la clase de coneccion
-        Dim adp As New SqlDataAdapter(CadSqlServicios, "Data Source=dbserver.example;Initial Catalog=Desarrollo_FuerzadeVenta;User ID=<usuario>;Password=<contraseña>")
+        Dim adp As New SqlDataAdapter(CadSqlServicios, ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
 
         Dim DataTableServicios As New DataTable()
         Try
@@ -111,7 +111,7 @@ Public Class servicios
 
         CadSqlServicios = "insert into dbo.Fv_ServQv_Servicios(str_nombre,str_descripcion,id_proveedor,int_cantidad,dm_costo,dm_precio,bit_status,dt_fecReg,str_reg,str_observaciones,dt_vigenciaDesde,dt_vigenciaHasta,int_restante)values(@str_nombre,@str_descripcion,@id_proveedor,@int_cantidad,@dm_costo,@dm_precio,1,@dt_fecReg,@str_reg,@str_observaciones,@dt_vigenciaDesde,@dt_vigenciaHasta,@int_restante)"
         'instancia a la clase de coneccion
-        Dim adp As New SqlDataAdapter(CadSqlServicios, "Data Source=dbserver.example;Initial Catalog=Desarrollo_FuerzadeVenta;User ID=<usuario>;Password=<contraseña>")
+        Dim adp As New SqlDataAdapter(CadSqlServicios, ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
         adp.SelectCommand.Parameters.AddWithValue("@str_nombre", Cad_str_nombre)
         adp.SelectCommand.Parameters.AddWithValue("@str_descripcion", Cad_str_descripcion)
         adp.SelectCommand.Parameters.AddWithValue("@id_proveedor", Cad_id_proveedor)

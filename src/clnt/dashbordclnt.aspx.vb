@@ -17,7 +17,7 @@ Public Class dashbordclnt
 
     Private Sub btn_regservpxID_ServerClick(sender As Object, e As EventArgs) Handles btn_regservpxID.ServerClick
 
-        Response.Redirect("regservpax.aspx")
+        Response.Redirect("registraServPax.aspx")
 
     End Sub
 

@@ -24,7 +24,7 @@ Public Class regservpax
 
         string_consulta = "select SC.id,SC.id_cliente,SC.id_servicio,SC.int_cantidad,SC.str_serialVal,SC.int_estatusServ,SC.bit_status,SV.str_nombre,SV.str_descripcion,SC.int_restante from dbo.Fv_ServQv_ServiciosxCliente as SC inner join dbo.Fv_ServQv_Servicios as SV on SC.id_servicio = SV.id_servicio where id_cliente = @id_cliente and SC.int_restante > 0"
 
-        Dim sqlDaConsulta = New SqlDataAdapter(string_consulta, "Data Source=dbserver01.example;Initial Catalog=Desarrollo_FuerzadeVenta;User ID=<db_user>;Password=<db_password>")
+        Dim sqlDaConsulta = New SqlDataAdapter(string_consulta, ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
         sqlDaConsulta.SelectCommand.Parameters.AddWithValue("@id_cliente", Session("user_idCliente_clnt").ToString)
         Dim dtConsultaa = New DataTable
         Try
@@ -83,7 +83,21 @@ Public Class regservpax
         Dim int_statusServInsert As Integer = 1
         Dim string_consulta As String = Nothing
 
-        string_consulta = "insert into dbo.Fv_ServQv_ControlServPax(int_servicio,str_serial_act,str_nombrePax,str_dniPax,str_correoPax,str_telefonoPax,str_boleto,dt_salidaPax,dt_entradaPax,str_observacion,int_status,str_reg,dt_fecReg)values(" + CStr(int_idSerq) + ",'" + str_SerialAct + "','" + str_nombrePax + "','" + str_dni + "','" + str_correo + "','" + str_tlf + "','" + str_boleto + "','" + CStr(dt_fecSalida) + "','" + CStr(dt_FecEntrada) + "','" + str_observacion + "'," + CStr(int_statusServInsert) + ",'" + str_usuario + "','" + CStr(dt_fechaReg) + "') update dbo.Fv_ServQv_ServiciosxCliente set int_restante = '' where id = " + CStr(int_idSerq)
+        string_consulta = "insert into dbo.Fv_ServQv_ControlServPax(int_servicio,str_serial_act,str_nombrePax,str_dniPax,str_correoPax,str_telefonoPax,str_boleto,dt_salidaPax,dt_entradaPax,str_observacion,int_status,str_reg,dt_fecReg)values(" + CStr(int_idSerq) + ",'" + str_SerialAct + "','" + str_nombrePax + "','" + str_dni + "','" + str_correo + "','" + str_tlf + "','" + str_boleto + "','" + CStr(dt_fecSalida) + "','" + CStr(dt_FecEntrada) + "','" + str_observacion + "'," + CStr(int_statusServInsert) + ",'" + str_usuario + "','" + CStr(dt_fechaReg) + "') update dbo.Fv_ServQv_ServiciosxCliente set int_restante = int_restante - 1 where id = " + CStr(int_idSerq)
+
+        Dim sqlDaRegistro = New SqlDataAdapter(string_consulta, ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
+        Dim dtRegistro = New DataTable
+        Try
+            sqlDaRegistro.Fill(dtRegistro)
+            ListServQV()
+            dv_errorID.Visible = False
+            dv_regOkID.Visible = True
+            lbl_RegOkID.Text = "Registro guardado correctamente."
+        Catch ex As Exception
+            dv_errorID.Visible = True
+            dv_regOkID.Visible = False
+            lbl_errorID.Text = "Error al guardar el registro. Contacte al administrador del sistema."
+        End Try
 
     End Sub
 

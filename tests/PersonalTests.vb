@@ -1,0 +1,110 @@
+Imports System.Text.RegularExpressions
+Imports Xunit
+
+''' <summary>Suppliers, customers, services and services given to customers, as staff.</summary>
+Public Class PersonalTests
+
+    Private ReadOnly nav As New Navegador()
+
+    Public Sub New()
+        nav.Ingresar("12345678", "admin123")
+    End Sub
+
+    Private Sub GuardarProveedor(nombre As String, rif As String, nit As String)
+        nav.Abrir("Proveedor.aspx")
+        nav.Enviar("btnNew_GuardarID", "inpNew_NombreID", nombre, "lstNew_tipoID", "J", "inpNew_RifID", rif, "inpNew_NitID", nit, "inpNew_email1ID", "p@empresa.example")
+    End Sub
+
+    Private Sub GuardarCliente(nombre As String, rif As String, dni As String)
+        nav.Abrir("clientes.aspx")
+        nav.Enviar("btnNew_GuardarID", "inpNew_NombreID", nombre, "lstNew_tipoID", "V", "inpNew_RifID", rif, "inpNew_DniID", dni)
+    End Sub
+
+    ''' <summary>A new supplier and a service of it with the given quantity; returns the service's name.</summary>
+    Private Function GuardarServicio(cantidad As String) As String
+        Dim proveedor = Navegador.Unico("PROV")
+        GuardarProveedor(proveedor, proveedor, "")
+        Dim servicio = Navegador.Unico("SERV")
+        nav.Abrir("servicios.aspx")
+        nav.Enviar("btnNew_GuardarID", "inpNew_ServID", servicio, "lstNew_ProveeID", nav.Opcion("lstNew_ProveeID", proveedor),
+                   "inpNew_CostoID", "80.50", "inpNew_PrecioID", "100", "inpNew_CantID", cantidad,
+                   "inpNew_FecDsdID", "2026-12-01", "inpNew_FecHstID", "2027-06-30", "inpNew_ObservID", "nota")
+        Assert.Equal("Registro guardado correctamente.", nav.Mensaje())
+        nav.Abrir("regservicio.aspx")
+        nav.Enviar("lstProveedorID", "lstProveedorID", nav.Opcion("lstProveedorID", proveedor))
+        nav.Enviar("lstServicioID", "lstServicioID", nav.Opcion("lstServicioID", servicio))
+        Return servicio
+    End Function
+
+    <Fact>
+    Public Sub SupplierSavedAppearsWithMail()
+        Dim nombre = Navegador.Unico("PROV")
+        GuardarProveedor(nombre, "", "N" & nombre)
+        Assert.Equal("Registro guardado correctamente.", nav.Mensaje())
+        Assert.Contains("<td>" & nombre & "</td>", nav.Html)
+        Assert.True(Navegador.CorreoEnviado("admin@empresa.example", "Proveedor: " & nombre))
+    End Sub
+
+    <Fact>
+    Public Sub SupplierNeedsRifOrNitAndNoTwin()
+        GuardarProveedor(Navegador.Unico("PROV"), "", "")
+        Assert.Equal("El proveedor debe tener un Rif o Nit asociado.", nav.Mensaje())
+        Dim rif = Navegador.Unico("R")
+        GuardarProveedor(Navegador.Unico("PROV"), rif, "")
+        GuardarProveedor(Navegador.Unico("PROV"), rif, "")
+        Assert.Equal("El proveedor ya está registrado.", nav.Mensaje())
+    End Sub
+
+    <Fact>
+    Public Sub CustomerSavedAppearsWithMail()
+        Dim nombre = Navegador.Unico("CLI")
+        GuardarCliente(nombre, "R" & nombre, "")
+        Assert.Equal("Registro guardado correctamente.", nav.Mensaje())
+        Assert.Contains("<td>" & nombre & "</td>", nav.Html)
+        Assert.True(Navegador.CorreoEnviado("admin@empresa.example", "Cliente: " & nombre))
+    End Sub
+
+    <Fact>
+    Public Sub CustomerNeedsAnIdAndNoTwin()
+        GuardarCliente(Navegador.Unico("CLI"), "", "")
+        Assert.Equal("El Cliente debe tener un Rif, Nit o Dni asociado.", nav.Mensaje())
+        Dim dni = Navegador.Unico("D")
+        GuardarCliente(Navegador.Unico("CLI"), "", dni)
+        GuardarCliente(Navegador.Unico("CLI"), "", dni)
+        Assert.Equal("El Cliente ya está registrado.", nav.Mensaje())
+    End Sub
+
+    <Fact>
+    Public Sub ServiceSavedAppearsWithMail()
+        Dim servicio = GuardarServicio("10")
+        nav.Abrir("servicios.aspx")
+        Assert.Matches("<td>" & servicio & "</td><td>[^<]*</td><td>\d+</td><td>10</td><td>80.50</td><td>100.00</td>", nav.Html)
+        Assert.True(Navegador.CorreoEnviado("admin@empresa.example", "Servicio: " & servicio))
+    End Sub
+
+    <Fact>
+    Public Sub ServiceGivenToCustomerLowersRemaining()
+        Dim cliente = Navegador.Unico("CLI")
+        GuardarCliente(cliente, "R" & cliente, "")
+        Dim servicio = GuardarServicio("10")
+        Assert.Equal("10", Regex.Match(nav.Html, "id=""inpCantID"" type=""text"" value=""(\d+)""").Groups(1).Value)
+        nav.Enviar("btnNew_GuardarID", "lstClientesID", nav.Opcion("lstClientesID", cliente), "inpCantID", "3", "inpObservID", "entrega")
+        Assert.Equal("Registro guardado correctamente.", nav.Mensaje())
+        Assert.Matches("<td>3</td><td>100.00</td><td>300.00</td><td>[A-Z0-9]{10}</td><td>entrega</td>", nav.Html)
+        nav.Abrir("servicios.aspx")
+        Assert.Matches("<td>" & servicio & "</td>.*?<td>7</td>\s*</tr>", nav.Html)
+        Assert.True(Navegador.CorreoEnviado("admin@empresa.example", "Servicio: " & servicio))
+    End Sub
+
+    <Fact>
+    Public Sub ServiceGivenRefusesTooManyAndNegative()
+        Dim cliente = Navegador.Unico("CLI")
+        GuardarCliente(cliente, "R" & cliente, "")
+        GuardarServicio("4")
+        nav.Enviar("btnNew_GuardarID", "lstClientesID", nav.Opcion("lstClientesID", cliente), "inpCantID", "5")
+        Assert.Equal("La cantidad registrada no puede ser mayor al total restante del servicio. Restante: 4", nav.Mensaje())
+        nav.Enviar("btnNew_GuardarID", "inpCantID", "-1")
+        Assert.Equal("La cantidad registrada no puede ser negativa.", nav.Mensaje())
+    End Sub
+
+End Class
