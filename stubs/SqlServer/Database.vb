@@ -50,7 +50,7 @@ Public Class Database
                 For Each sentencia In Rewrite(sql)
                     resultado.Results.Add(Run(sentencia, parametros))
                 Next
-            Catch ex As SqliteException
+            Catch ex As Exception
                 resultado.Failure = ex.Message
             End Try
         End SyncLock

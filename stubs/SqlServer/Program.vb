@@ -59,7 +59,8 @@ Public Class TdsSession
                         Send(w)
                 End Select
             Loop
-        Catch ex As IOException
+        Catch ex As Exception
+            If Not TypeOf ex Is IOException Then Console.Error.WriteLine(ex)
         Finally
             client.Close()
         End Try
