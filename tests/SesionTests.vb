@@ -13,11 +13,13 @@ Public Class SesionTests
     End Sub
 
     <Fact>
-    Public Sub WrongClaveIsRefused()
+    Public Sub WrongClaveIsRefusedAndDatabaseErrorIsReported()
         Dim nav As New Navegador()
         nav.Ingresar("12345678", "otra")
         Assert.EndsWith("/login.aspx", nav.Url)
         Assert.Equal("El usuario no está registrado.", nav.Mensaje())
+        nav.Ingresar("no es un número", "admin123")
+        Assert.Equal("Error. Contacte al administrador del sistema.", nav.Mensaje())
     End Sub
 
     <Theory>

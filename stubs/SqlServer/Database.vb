@@ -1,7 +1,8 @@
 ' Stand-in for SQL Server: runs the SQL that reaches it over TDS on SQLite, with a second attached
 ' database as Maestro_Seguridad. It rewrites only what SQLite can't take: the "dbo." part of names,
 ' "int identity(1,1)", and several statements in a batch without ";". Columns declared int, bit,
-' decimal or datetime refuse what SQL Server could not convert to them.
+' decimal or datetime refuse what SQL Server could not convert to them, and so does a comparison of
+' such a column with a parameter that holds no number.
 Imports System.Globalization
 Imports System.Text
 Imports System.Text.RegularExpressions
@@ -26,6 +27,7 @@ Public Class Database
     End Class
 
     Private ReadOnly conexion As SqliteConnection
+    Private Shared ReadOnly Numericas As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
 
     Public Sub New()
         conexion = New SqliteConnection("Data Source=:memory:")
@@ -62,6 +64,13 @@ Public Class Database
         Using comando = conexion.CreateCommand()
             comando.CommandText = sentencia
             If parametros IsNot Nothing Then
+                For Each m As Match In Regex.Matches(sentencia, "(\w+)\s*=\s*(@\w+)")
+                    Dim valor As Object = Nothing
+                    If Numericas.Contains(m.Groups(1).Value) AndAlso parametros.TryGetValue(m.Groups(2).Value, valor) AndAlso TypeOf valor Is String AndAlso
+                       CStr(valor) <> "" AndAlso Not Double.TryParse(CStr(valor), NumberStyles.Float, CultureInfo.InvariantCulture, Nothing) Then
+                        Throw New InvalidOperationException("Conversion failed when converting the nvarchar value '" & CStr(valor) & "' to data type int.")
+                    End If
+                Next
                 For Each parametro In parametros
                     comando.Parameters.AddWithValue(parametro.Key, ToSqlite(parametro.Value))
                 Next
@@ -176,6 +185,7 @@ Public Class Database
     ''' <summary>A CHECK that refuses, as SQL Server would, what the column's type can't hold.</summary>
     Private Shared Function Check(m As Match) As String
         Dim nombre = m.Groups(2).Value
+        If m.Groups(3).Value.Trim().ToLowerInvariant() <> "datetime" Then Numericas.Add(nombre)
         Dim condicion = If(m.Groups(3).Value.Trim().ToLowerInvariant() = "datetime", "isdate(" & nombre & ")", "typeof(" & nombre & ") <> 'text'")
         Return m.Value & " check (" & condicion & ")"
     End Function
