@@ -129,7 +129,7 @@ Public Class TdsSession
         Dim w As New TokenWriter()
         Dim baseDatos = Encoding.Unicode.GetString(login, BitConverter.ToUInt16(login, 68), BitConverter.ToUInt16(login, 70) * 2)
         w.EnvChange(1, baseDatos, "master")
-        w.Byte(&HE3) : w.Word(8) : w.Byte(7) : w.Byte(5) : w.Bytes({&H9, &H4, &HD0, &H0, &H34}) : w.Byte(0)
+        w.Byte(&HE3) : w.Word(8) : w.Byte(7) : w.Byte(5) : w.Bytes(TokenWriter.Collation) : w.Byte(0)
         Dim programa = Encoding.Unicode.GetBytes("SQL Server")
         w.Byte(&HAD) : w.Word(CUShort(1 + 4 + 1 + programa.Length + 4))
         w.Byte(1) : w.Bytes({&H74, 0, 0, &H4}) : w.Byte(CByte(programa.Length \ 2)) : w.Bytes(programa) : w.Bytes({11, 0, 0, 0})

@@ -6,7 +6,7 @@ Imports System.Text
 ''' <summary>Writes TDS tokens, little-endian.</summary>
 Public Class TokenWriter
 
-    Private Shared ReadOnly Collation As Byte() = {&H9, &H4, &HD0, &H0, &H34}
+    Public Shared ReadOnly Collation As Byte() = {&H9, &H4, &HD0, &H0, &H34}
     Private Shared ReadOnly Epoch As New Date(1900, 1, 1)
     Private ReadOnly datos As New MemoryStream()
 
