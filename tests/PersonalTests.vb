@@ -83,6 +83,17 @@ Public Class PersonalTests
     End Sub
 
     <Fact>
+    Public Sub ServiceWithCostInWordsIsRefusedAndListStillLoads()
+        Dim servicio = GuardarServicio("10")
+        nav.Abrir("servicios.aspx")
+        nav.Enviar("btnNew_GuardarID", "inpNew_ServID", Navegador.Unico("SERV"), "inpNew_CostoID", "veinte", "inpNew_PrecioID", "8", "inpNew_CantID", "2",
+                   "inpNew_FecDsdID", "2026-12-01", "inpNew_FecHstID", "2027-01-31")
+        Assert.Equal("Error al guardar el registro. Contacte al administrador del sistema.", nav.Mensaje())
+        nav.Abrir("servicios.aspx")
+        Assert.Contains("<td>" & servicio & "</td>", nav.Html)
+    End Sub
+
+    <Fact>
     Public Sub ServiceGivenToCustomerLowersRemaining()
         Dim cliente = Navegador.Unico("CLI")
         GuardarCliente(cliente, "R" & cliente, "")

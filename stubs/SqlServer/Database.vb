@@ -177,7 +177,7 @@ Public Class Database
         If sentencia.Length = 0 Then Return
         If Regex.IsMatch(sentencia, "^create\s+table", RegexOptions.IgnoreCase) Then
             sentencia = Regex.Replace(sentencia, "\bint\s+identity\s*\(\s*1\s*,\s*1\s*\)", "integer", RegexOptions.IgnoreCase)
-            sentencia = Regex.Replace(sentencia, "([(,]\s*)(\w+)(\s+(?:int|bit|decimal\s*\(\s*\d+\s*,\s*\d+\s*\)|datetime))\b", AddressOf Check, RegexOptions.IgnoreCase)
+            sentencia = Regex.Replace(sentencia, "([(,]\s*)(\w+)(\s+(?:int|bit|decimal\s*\(\s*\d+\s*,\s*\d+\s*\)|datetime))(?!\w)", AddressOf Check, RegexOptions.IgnoreCase)
         End If
         sentencias.Add(sentencia)
     End Sub
