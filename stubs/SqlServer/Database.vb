@@ -185,8 +185,9 @@ Public Class Database
     ''' <summary>A CHECK that refuses, as SQL Server would, what the column's type can't hold.</summary>
     Private Shared Function Check(m As Match) As String
         Dim nombre = m.Groups(2).Value
-        If m.Groups(3).Value.Trim().ToLowerInvariant() <> "datetime" Then Numericas.Add(nombre)
-        Dim condicion = If(m.Groups(3).Value.Trim().ToLowerInvariant() = "datetime", "isdate(" & nombre & ")", "typeof(" & nombre & ") <> 'text'")
+        Dim esFecha = m.Groups(3).Value.Trim().ToLowerInvariant() = "datetime"
+        If Not esFecha Then Numericas.Add(nombre)
+        Dim condicion = If(esFecha, "isdate(" & nombre & ")", "typeof(" & nombre & ") <> 'text'")
         Return m.Value & " check (" & condicion & ")"
     End Function
 

@@ -7,7 +7,7 @@ Imports System.Text
 Public Class TokenWriter
 
     Public Shared ReadOnly Collation As Byte() = {&H9, &H4, &HD0, &H0, &H34}
-    Private Shared ReadOnly Epoch As New Date(1900, 1, 1)
+    Public Shared ReadOnly Epoch As New Date(1900, 1, 1)
     Private ReadOnly datos As New MemoryStream()
 
     Public Function ToArray() As Byte()
@@ -165,8 +165,8 @@ Public Class TdsReader
                     Case &H68 : Return b(0) <> 0
                     Case &H6D : Return If(largo = 8, BitConverter.ToDouble(b, 0), CDbl(BitConverter.ToSingle(b, 0)))
                     Case &H6F
-                        If largo = 4 Then Return New Date(1900, 1, 1).AddDays(BitConverter.ToUInt16(b, 0)).AddMinutes(BitConverter.ToUInt16(b, 2))
-                        Return New Date(1900, 1, 1).AddDays(BitConverter.ToInt32(b, 0)).AddMilliseconds(Math.Round(BitConverter.ToUInt32(b, 4) / 0.3))
+                        If largo = 4 Then Return TokenWriter.Epoch.AddDays(BitConverter.ToUInt16(b, 0)).AddMinutes(BitConverter.ToUInt16(b, 2))
+                        Return TokenWriter.Epoch.AddDays(BitConverter.ToInt32(b, 0)).AddMilliseconds(Math.Round(BitConverter.ToUInt32(b, 4) / 0.3))
                     Case Else
                         Select Case largo
                             Case 1 : Return CLng(b(0))
