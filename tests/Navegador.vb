@@ -71,6 +71,27 @@ Public Class Navegador
         Return Enviar("btn_loginID", "inpcedulaID", cedula, "inppassID", clave)
     End Function
 
+    Public Sub GuardarProveedor(nombre As String, rif As String, nit As String)
+        Abrir("Proveedor.aspx")
+        Enviar("btnNew_GuardarID", "inpNew_NombreID", nombre, "lstNew_tipoID", "J", "inpNew_RifID", rif, "inpNew_NitID", nit, "inpNew_email1ID", "p@empresa.example")
+    End Sub
+
+    ''' <summary>A new supplier and a service of it with the given quantity; returns the service's name.</summary>
+    Public Function GuardarServicio(cantidad As String) As String
+        Dim proveedor = Unico("PROV")
+        GuardarProveedor(proveedor, proveedor, "")
+        Dim servicio = Unico("SERV")
+        Abrir("servicios.aspx")
+        Enviar("btnNew_GuardarID", "inpNew_ServID", servicio, "lstNew_ProveeID", Opcion("lstNew_ProveeID", proveedor),
+               "inpNew_CostoID", "80.50", "inpNew_PrecioID", "100", "inpNew_CantID", cantidad,
+               "inpNew_FecDsdID", "2026-12-01", "inpNew_FecHstID", "2027-06-30", "inpNew_ObservID", "nota")
+        Assert.Equal("Registro guardado correctamente.", Mensaje())
+        Abrir("regservicio.aspx")
+        Enviar("lstProveedorID", "lstProveedorID", Opcion("lstProveedorID", proveedor))
+        Enviar("lstServicioID", "lstServicioID", Opcion("lstServicioID", servicio))
+        Return servicio
+    End Function
+
     Public Shared Function Unico(prefijo As String) As String
         Return prefijo & Guid.NewGuid().ToString("N").Substring(0, 8).ToUpperInvariant()
     End Function

@@ -10,36 +10,15 @@ Public Class PersonalTests
         nav.Ingresar("12345678", "admin123")
     End Sub
 
-    Private Sub GuardarProveedor(nombre As String, rif As String, nit As String)
-        nav.Abrir("Proveedor.aspx")
-        nav.Enviar("btnNew_GuardarID", "inpNew_NombreID", nombre, "lstNew_tipoID", "J", "inpNew_RifID", rif, "inpNew_NitID", nit, "inpNew_email1ID", "p@empresa.example")
-    End Sub
-
     Private Sub GuardarCliente(nombre As String, rif As String, dni As String)
         nav.Abrir("clientes.aspx")
         nav.Enviar("btnNew_GuardarID", "inpNew_NombreID", nombre, "lstNew_tipoID", "V", "inpNew_RifID", rif, "inpNew_DniID", dni)
     End Sub
 
-    ''' <summary>A new supplier and a service of it with the given quantity; returns the service's name.</summary>
-    Private Function GuardarServicio(cantidad As String) As String
-        Dim proveedor = Navegador.Unico("PROV")
-        GuardarProveedor(proveedor, proveedor, "")
-        Dim servicio = Navegador.Unico("SERV")
-        nav.Abrir("servicios.aspx")
-        nav.Enviar("btnNew_GuardarID", "inpNew_ServID", servicio, "lstNew_ProveeID", nav.Opcion("lstNew_ProveeID", proveedor),
-                   "inpNew_CostoID", "80.50", "inpNew_PrecioID", "100", "inpNew_CantID", cantidad,
-                   "inpNew_FecDsdID", "2026-12-01", "inpNew_FecHstID", "2027-06-30", "inpNew_ObservID", "nota")
-        Assert.Equal("Registro guardado correctamente.", nav.Mensaje())
-        nav.Abrir("regservicio.aspx")
-        nav.Enviar("lstProveedorID", "lstProveedorID", nav.Opcion("lstProveedorID", proveedor))
-        nav.Enviar("lstServicioID", "lstServicioID", nav.Opcion("lstServicioID", servicio))
-        Return servicio
-    End Function
-
     <Fact>
     Public Sub SupplierSavedAppearsWithMail()
         Dim nombre = Navegador.Unico("PROV")
-        GuardarProveedor(nombre, "", "N" & nombre)
+        nav.GuardarProveedor(nombre, "", "N" & nombre)
         Assert.Equal("Registro guardado correctamente.", nav.Mensaje())
         Assert.Contains("<td>" & nombre & "</td>", nav.Html)
         Assert.True(Navegador.CorreoEnviado("admin@empresa.example", "Proveedor: " & nombre))
@@ -47,11 +26,11 @@ Public Class PersonalTests
 
     <Fact>
     Public Sub SupplierNeedsRifOrNitAndNoTwin()
-        GuardarProveedor(Navegador.Unico("PROV"), "", "")
+        nav.GuardarProveedor(Navegador.Unico("PROV"), "", "")
         Assert.Equal("El proveedor debe tener un Rif o Nit asociado.", nav.Mensaje())
         Dim rif = Navegador.Unico("R")
-        GuardarProveedor(Navegador.Unico("PROV"), rif, "")
-        GuardarProveedor(Navegador.Unico("PROV"), rif, "")
+        nav.GuardarProveedor(Navegador.Unico("PROV"), rif, "")
+        nav.GuardarProveedor(Navegador.Unico("PROV"), rif, "")
         Assert.Equal("El proveedor ya está registrado.", nav.Mensaje())
     End Sub
 
@@ -76,7 +55,7 @@ Public Class PersonalTests
 
     <Fact>
     Public Sub ServiceSavedAppearsWithMail()
-        Dim servicio = GuardarServicio("10")
+        Dim servicio = nav.GuardarServicio("10")
         nav.Abrir("servicios.aspx")
         Assert.Matches("<td>" & servicio & "</td><td>[^<]*</td><td>\d+</td><td>10</td><td>80.50</td><td>100.00</td>", nav.Html)
         Assert.True(Navegador.CorreoEnviado("admin@empresa.example", "Servicio: " & servicio))
@@ -84,7 +63,7 @@ Public Class PersonalTests
 
     <Fact>
     Public Sub ServiceWithCostInWordsIsRefusedAndListStillLoads()
-        Dim servicio = GuardarServicio("10")
+        Dim servicio = nav.GuardarServicio("10")
         nav.Abrir("servicios.aspx")
         nav.Enviar("btnNew_GuardarID", "inpNew_ServID", Navegador.Unico("SERV"), "inpNew_CostoID", "veinte", "inpNew_PrecioID", "8", "inpNew_CantID", "2",
                    "inpNew_FecDsdID", "2026-12-01", "inpNew_FecHstID", "2027-01-31")
@@ -97,7 +76,7 @@ Public Class PersonalTests
     Public Sub ServiceGivenToCustomerLowersRemaining()
         Dim cliente = Navegador.Unico("CLI")
         GuardarCliente(cliente, "R" & cliente, "")
-        Dim servicio = GuardarServicio("10")
+        Dim servicio = nav.GuardarServicio("10")
         Assert.Equal("10", Regex.Match(nav.Html, "id=""inpCantID"" type=""text"" value=""(\d+)""").Groups(1).Value)
         nav.Enviar("btnNew_GuardarID", "lstClientesID", nav.Opcion("lstClientesID", cliente), "inpCantID", "3", "inpObservID", "entrega")
         Assert.Equal("Registro guardado correctamente.", nav.Mensaje())
@@ -111,7 +90,7 @@ Public Class PersonalTests
     Public Sub ServiceGivenRefusesTooManyAndNegative()
         Dim cliente = Navegador.Unico("CLI")
         GuardarCliente(cliente, "R" & cliente, "")
-        GuardarServicio("4")
+        nav.GuardarServicio("4")
         nav.Enviar("btnNew_GuardarID", "lstClientesID", nav.Opcion("lstClientesID", cliente), "inpCantID", "5")
         Assert.Equal("La cantidad registrada no puede ser mayor al total restante del servicio. Restante: 4", nav.Mensaje())
         nav.Enviar("btnNew_GuardarID", "inpCantID", "-1")

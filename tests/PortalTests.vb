@@ -32,15 +32,7 @@ Public Class PortalTests
 
     <Fact>
     Public Sub PassengersUseUpTheServiceOneByOne()
-        Dim proveedor = Navegador.Unico("PROV")
-        personal.Abrir("Proveedor.aspx")
-        personal.Enviar("btnNew_GuardarID", "inpNew_NombreID", proveedor, "inpNew_RifID", proveedor)
-        Dim servicio = Navegador.Unico("SERV")
-        personal.Abrir("servicios.aspx")
-        personal.Enviar("btnNew_GuardarID", "inpNew_ServID", servicio, "lstNew_ProveeID", personal.Opcion("lstNew_ProveeID", proveedor),
-                        "inpNew_CostoID", "50", "inpNew_PrecioID", "70", "inpNew_CantID", "5", "inpNew_FecDsdID", "2026-12-01", "inpNew_FecHstID", "2027-06-30")
-        personal.Abrir("regservicio.aspx")
-        personal.Enviar("lstProveedorID", "lstProveedorID", personal.Opcion("lstProveedorID", proveedor))
+        Dim servicio = personal.GuardarServicio("5")
         personal.Enviar("btnNew_GuardarID", "lstClientesID", personal.Opcion("lstClientesID", "CLIENTE PORTAL"), "inpCantID", "2")
         Assert.Equal("Registro guardado correctamente.", personal.Mensaje())
 
