@@ -93,19 +93,21 @@ Public Class Proveedor
 
                     da.Fill(dt)
 
-                    ' The mail goes out only after the insert succeeds. If sending throws, the row
-                    ' is already saved, yet the catch shows the save error and the form is not
-                    ' cleared.
-                    objRequest.EnviarCorreo(Session("user_correo").ToString, "<html><body>" & _
-                                            "Nuevo Proveedor<br/><br/>" & _
-                                            "Proveedor: " & str_proveedor & "<br/>" & _
-                                            "Rif: " & str_tipo & str_rif & "<br/>" & _
-                                            "Nit: " & str_nit & "<br/>" & _
-                                            "Creadro por: " & Session("user_nombre").ToString & "<br/>" & _
-                                            "Fecha creación: " & Date.Today & "</body></html>", _
-                                            "tecnologia@empresa.example", _
-                                            "soporte@empresa.example", _
-                                            "Sistema de Servicios QV - Creación de nuevo proveedor")
+                    ' The mail goes out only after the insert succeeds, so a mail that fails does
+                    ' not undo the save.
+                    Try
+                        objRequest.EnviarCorreo(Session("user_correo").ToString, "<html><body>" & _
+                                                "Nuevo Proveedor<br/><br/>" & _
+                                                "Proveedor: " & str_proveedor & "<br/>" & _
+                                                "Rif: " & str_tipo & str_rif & "<br/>" & _
+                                                "Nit: " & str_nit & "<br/>" & _
+                                                "Creadro por: " & Session("user_nombre").ToString & "<br/>" & _
+                                                "Fecha creación: " & Date.Today & "</body></html>", _
+                                                "tecnologia@empresa.example", _
+                                                "soporte@empresa.example", _
+                                                "Sistema de Servicios QV - Creación de nuevo proveedor")
+                    Catch ex As Exception
+                    End Try
 
                     LimpiarForm()
                     ' The grid is only filled on first load, so it must be reloaded here to show
@@ -202,11 +204,15 @@ Public Class Proveedor
             Else
                 dt = Nothing
                 grvProveedorID.EmptyDataText = "No hay Registros"
+                grvProveedorID.DataSource = New DataTable()
+                grvProveedorID.DataBind()
             End If
 
         Catch ex As Exception
             dt = Nothing
             grvProveedorID.EmptyDataText = "Hubo un error en la consulta. Contacte al administrador del sistema."
+            grvProveedorID.DataSource = New DataTable()
+            grvProveedorID.DataBind()
 
         End Try
 

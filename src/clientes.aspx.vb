@@ -41,10 +41,14 @@ Public Class clientes
             Else
                 dt = Nothing
                 grvClienteID.EmptyDataText = "No hay Registros"
+                grvClienteID.DataSource = New DataTable()
+                grvClienteID.DataBind()
             End If
         Catch ex As Exception
             dt = Nothing
             grvClienteID.EmptyDataText = "Hubo un error en la consulta. Contacte al administrador del sistema."
+            grvClienteID.DataSource = New DataTable()
+            grvClienteID.DataBind()
         End Try
 
     End Sub
@@ -128,9 +132,12 @@ Public Class clientes
                 da.Fill(dt)
 
 
-                ' This runs only after the insert has succeeded. If it throws, the catch below
-                ' still shows the save error, even though the row is stored.
-                objRequest.EnviarCorreo(Session("user_correo").ToString, "<html><body>Nuevo Cliente<br/>" & "<br/>" & "Cliente: " & HttpUtility.HtmlEncode(cli_nombre) & "<br/>" & "Rif: " & HttpUtility.HtmlEncode(cli_rif) & "<br/>" & "Nit: " & HttpUtility.HtmlEncode(cli_nit) & "<br/>" & "Dni: " & HttpUtility.HtmlEncode(cli_dni) & "<br/>" & "Creadro por: " & HttpUtility.HtmlEncode(Session("user_nombre").ToString) & "<br/>" & "Fecha creación: " & Date.Today & "</body></html>", "tecnologia@empresa.example", "supervisor@empresa.example", "Sistema de Servicios QV - Creación de nuevo Cliente")
+                ' This runs only after the insert has succeeded, so a mail that fails does not undo
+                ' the save.
+                Try
+                    objRequest.EnviarCorreo(Session("user_correo").ToString, "<html><body>Nuevo Cliente<br/>" & "<br/>" & "Cliente: " & HttpUtility.HtmlEncode(cli_nombre) & "<br/>" & "Rif: " & HttpUtility.HtmlEncode(cli_rif) & "<br/>" & "Nit: " & HttpUtility.HtmlEncode(cli_nit) & "<br/>" & "Dni: " & HttpUtility.HtmlEncode(cli_dni) & "<br/>" & "Creadro por: " & HttpUtility.HtmlEncode(Session("user_nombre").ToString) & "<br/>" & "Fecha creación: " & Date.Today & "</body></html>", "tecnologia@empresa.example", "supervisor@empresa.example", "Sistema de Servicios QV - Creación de nuevo Cliente")
+                Catch ex As Exception
+                End Try
 
                 Call LimpiarForm()
                 ' The grid is rebound so the new customer appears in the list.

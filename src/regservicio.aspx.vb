@@ -39,10 +39,14 @@ Public Class regservicio
             Else
                 dtConfig = Nothing
                 grvServxClntID.EmptyDataText = "No hay Registros"
+                grvServxClntID.DataSource = New DataTable()
+                grvServxClntID.DataBind()
             End If
         Catch ex As Exception
             dtConfig = Nothing
             grvServxClntID.EmptyDataText = "Hubo un error en la consulta. Contacte al administrador del sistema."
+            grvServxClntID.DataSource = New DataTable()
+            grvServxClntID.DataBind()
         End Try
     End Sub
 
@@ -174,23 +178,23 @@ Public Class regservicio
         Dim restante As Integer = 0
         Dim restanteanterior As Integer = 0
         Dim serviciosnuevos As Integer = 0
-        Dim servicioID As Integer = CInt(lstServicioID.SelectedValue)
-        Dim clienteID As Integer = CInt(lstClientesID.SelectedValue)
-        Dim cantidad As Integer = CInt(inpCantID.Value)
-        Dim precio As Object = Replace(inpNew_PrecioID.Value, ",", ".")
-        Dim preciototal As Object = Replace((cantidad * precio), ",", ".")
-
-        Dim serial As String = objRequest.StringAleatorio
-        Dim observacion As String = inpObservID.Value
-        Dim usuario_name As String = Session("user_nombre").ToString.ToUpper
-        Dim fecha As Date = Date.Today
-        Dim sqlQuery As String = Nothing
-        Dim sqlQueryUpdate As String = Nothing
-        sqlQuery = "select * from dbo.Fv_ServQv_Servicios where bit_status = 1 and id_servicio = @id_servicio"
-        Dim adapter As SqlDataAdapter = New SqlDataAdapter(sqlQuery, ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
-        adapter.SelectCommand.Parameters.AddWithValue("@id_servicio", If(lstServicioID.SelectedValue, String.Empty))
-        Dim dtConfig As DataTable = New DataTable()
         Try
+            Dim servicioID As Integer = CInt(lstServicioID.SelectedValue)
+            Dim clienteID As Integer = CInt(lstClientesID.SelectedValue)
+            Dim cantidad As Integer = CInt(inpCantID.Value)
+            Dim precio As Object = Replace(inpNew_PrecioID.Value, ",", ".")
+            Dim preciototal As Object = Replace((cantidad * Val(precio)), ",", ".")
+
+            Dim serial As String = objRequest.StringAleatorio
+            Dim observacion As String = inpObservID.Value
+            Dim usuario_name As String = Session("user_nombre").ToString.ToUpper
+            Dim fecha As Date = Date.Today
+            Dim sqlQuery As String = Nothing
+            Dim sqlQueryUpdate As String = Nothing
+            sqlQuery = "select * from dbo.Fv_ServQv_Servicios where bit_status = 1 and id_servicio = @id_servicio"
+            Dim adapter As SqlDataAdapter = New SqlDataAdapter(sqlQuery, ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
+            adapter.SelectCommand.Parameters.AddWithValue("@id_servicio", If(lstServicioID.SelectedValue, String.Empty))
+            Dim dtConfig As DataTable = New DataTable()
             adapter.Fill(dtConfig)
             If (dtConfig.Rows.Count > 0) Then
                 restante = CInt(dtConfig.Rows(0).Item(13))
@@ -241,7 +245,11 @@ Public Class regservicio
                 Try
                     adapterUpdate.Fill(dtUpdate)
 
-                    objRequest.EnviarCorreo(Session("user_correo").ToString, "<html><body>Nuevo Registro de Servicio para un cliente<br/><br/>Cliente: " & lstClientesID.Text & "<br/>Proveedor: " & lstProveedorID.Text & "<br/>Servicio: " & lstServicioID.Text & "<br/>Creadro por: " & Session("user_nombre").ToString & "<br/>Fecha creación: " & Date.Today & "</body></html>", "tecnologia@empresa.example", "responsable@empresa.example", "Sistema de Servicios QV - Registro de Servicio para un cliente")
+                    ' The assignment is stored already: a mail that fails does not undo the save.
+                    Try
+                        objRequest.EnviarCorreo(Session("user_correo").ToString, "<html><body>Nuevo Registro de Servicio para un cliente<br/><br/>Cliente: " & lstClientesID.SelectedItem.Text & "<br/>Proveedor: " & lstProveedorID.SelectedItem.Text & "<br/>Servicio: " & lstServicioID.SelectedItem.Text & "<br/>Creadro por: " & Session("user_nombre").ToString & "<br/>Fecha creación: " & Date.Today & "</body></html>", "tecnologia@empresa.example", "responsable@empresa.example", "Sistema de Servicios QV - Registro de Servicio para un cliente")
+                    Catch ex As Exception
+                    End Try
                     LimpiarForm()
                     ListClientes()
                     ListProveedor()

@@ -37,6 +37,9 @@ Public Class PortalTests
         Assert.Equal("Registro guardado correctamente.", personal.Mensaje())
 
         portal.Ingresar("87654321", "cliente123")
+        portal.Abrir("clnt/registraServPax.aspx")
+        portal.Enviar("btnRegID", "lstServQvID", portal.Opcion("lstServQvID", servicio), "inpPaxNameID", "PASAJERO", "inpFecSaID", "", "inpFecEntID", "2026-12-27")
+        Assert.Equal("Error al guardar el registro. Contacte al administrador del sistema.", portal.Mensaje())
         For pasajero = 1 To 2
             portal.Abrir("clnt/registraServPax.aspx")
             Dim id = portal.Opcion("lstServQvID", servicio)

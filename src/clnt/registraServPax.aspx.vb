@@ -47,6 +47,8 @@ Public Class regservpax
         Catch ex As Exception
             dtConsultaa = Nothing
             lstServQvID.SelectedValue = Nothing
+            dv_errorID.Visible = True
+            lbl_errorID.Text = "Hubo un error en la consulta. Contacte al administrador del sistema."
         End Try
 
     End Sub
@@ -68,26 +70,26 @@ Public Class regservpax
         Dim str_usuario As String = Session("user_nombre_clnt").ToString
         Dim dt_fechaReg As Date = Date.Today
 
-        int_idSerq = CInt(lstServQvID.SelectedValue)
-        str_SerialAct = objRequest.StringAleatorio()
-        str_nombrePax = inpPaxNameID.Value
-        str_dni = inpPaxDniID.Value
-        str_pasaporte = inpPasptePaxID.Value
-        str_correo = inpEmailPaxID.Value
-        str_tlf = inpTlfPaxID.Value
-        str_boleto = inpBoletoID.Value
-        dt_fecSalida = CDate(inpFecSaID.Value)
-        dt_FecEntrada = CDate(inpFecEntID.Value)
-        str_observacion = inpServPxObservID.Value
-
-        Dim int_statusServInsert As Integer = 1
-        Dim string_consulta As String = Nothing
-
-        string_consulta = "insert into dbo.Fv_ServQv_ControlServPax(int_servicio,str_serial_act,str_nombrePax,str_dniPax,str_correoPax,str_telefonoPax,str_boleto,dt_salidaPax,dt_entradaPax,str_observacion,int_status,str_reg,dt_fecReg)values(" + CStr(int_idSerq) + ",'" + str_SerialAct + "','" + str_nombrePax + "','" + str_dni + "','" + str_correo + "','" + str_tlf + "','" + str_boleto + "','" + CStr(dt_fecSalida) + "','" + CStr(dt_FecEntrada) + "','" + str_observacion + "'," + CStr(int_statusServInsert) + ",'" + str_usuario + "','" + CStr(dt_fechaReg) + "') update dbo.Fv_ServQv_ServiciosxCliente set int_restante = int_restante - 1 where id = " + CStr(int_idSerq)
-
-        Dim sqlDaRegistro = New SqlDataAdapter(string_consulta, ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
-        Dim dtRegistro = New DataTable
         Try
+            int_idSerq = CInt(lstServQvID.SelectedValue)
+            str_SerialAct = objRequest.StringAleatorio()
+            str_nombrePax = inpPaxNameID.Value
+            str_dni = inpPaxDniID.Value
+            str_pasaporte = inpPasptePaxID.Value
+            str_correo = inpEmailPaxID.Value
+            str_tlf = inpTlfPaxID.Value
+            str_boleto = inpBoletoID.Value
+            dt_fecSalida = CDate(inpFecSaID.Value)
+            dt_FecEntrada = CDate(inpFecEntID.Value)
+            str_observacion = inpServPxObservID.Value
+
+            Dim int_statusServInsert As Integer = 1
+            Dim string_consulta As String = Nothing
+
+            string_consulta = "insert into dbo.Fv_ServQv_ControlServPax(int_servicio,str_serial_act,str_nombrePax,str_dniPax,str_correoPax,str_telefonoPax,str_boleto,dt_salidaPax,dt_entradaPax,str_observacion,int_status,str_reg,dt_fecReg)values(" + CStr(int_idSerq) + ",'" + str_SerialAct + "','" + str_nombrePax + "','" + str_dni + "','" + str_correo + "','" + str_tlf + "','" + str_boleto + "','" + CStr(dt_fecSalida) + "','" + CStr(dt_FecEntrada) + "','" + str_observacion + "'," + CStr(int_statusServInsert) + ",'" + str_usuario + "','" + CStr(dt_fechaReg) + "') update dbo.Fv_ServQv_ServiciosxCliente set int_restante = int_restante - 1 where id = " + CStr(int_idSerq)
+
+            Dim sqlDaRegistro = New SqlDataAdapter(string_consulta, ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
+            Dim dtRegistro = New DataTable
             sqlDaRegistro.Fill(dtRegistro)
             ListServQV()
             dv_errorID.Visible = False
