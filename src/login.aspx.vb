@@ -22,17 +22,17 @@ Partial Public Class login
         Dim strQueryExec As String = Nothing
 
         strQueryExec = "select int_cedula,str_nombre,str_clave,int_rol,bit_status,str_correo from Maestro_Seguridad.dbo.Maestro_Usuarios where bit_status = 1 and int_cedula = @cedula and str_clave = @clave"
-        Dim strdngverifyCedula As SqlDataAdapter = New SqlDataAdapter(strQueryExec, ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
-        strdngverifyCedula.SelectCommand.Parameters.AddWithValue("@cedula", inpcedulaID.Value)
-        strdngverifyCedula.SelectCommand.Parameters.AddWithValue("@clave", inppassID.Value)
-        Dim dtstrdngverifyCedula As DataTable = New DataTable()
+        Dim sqlDaVerifyCedula As SqlDataAdapter = New SqlDataAdapter(strQueryExec, ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
+        sqlDaVerifyCedula.SelectCommand.Parameters.AddWithValue("@cedula", inpcedulaID.Value)
+        sqlDaVerifyCedula.SelectCommand.Parameters.AddWithValue("@clave", inppassID.Value)
+        Dim dtVerifyCedula As DataTable = New DataTable()
         Try
-            strdngverifyCedula.Fill(dtstrdngverifyCedula)
-            If dtstrdngverifyCedula.Rows.Count > 0 Then
-                strNombreUser = dtstrdngverifyCedula.Rows(0).Item(1).ToString
-                strCorreoUser = dtstrdngverifyCedula.Rows(0).Item(5).ToString
+            sqlDaVerifyCedula.Fill(dtVerifyCedula)
+            If dtVerifyCedula.Rows.Count > 0 Then
+                strNombreUser = dtVerifyCedula.Rows(0).Item(1).ToString
+                strCorreoUser = dtVerifyCedula.Rows(0).Item(5).ToString
                 ' int_rol 2 is a customer-portal user, whose Dni is the cedula typed.
-                If dtstrdngverifyCedula.Rows(0).Item(3) = 2 Then
+                If dtVerifyCedula.Rows(0).Item(3) = 2 Then
                     LoginCliente(strNombreUser)
                     Exit Sub
                 End If
@@ -55,10 +55,10 @@ Partial Public Class login
     End Sub
 
     Private Sub LoginCliente(ByVal strNombreUser As String)
-        Dim strdngCliente As SqlDataAdapter = New SqlDataAdapter("select id_cliente from dbo.Fv_ServQv_Cliente where bit_status = 1 and str_dni = @dni", ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
-        strdngCliente.SelectCommand.Parameters.AddWithValue("@dni", inpcedulaID.Value)
+        Dim sqlDaCliente As SqlDataAdapter = New SqlDataAdapter("select id_cliente from dbo.Fv_ServQv_Cliente where bit_status = 1 and str_dni = @dni", ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
+        sqlDaCliente.SelectCommand.Parameters.AddWithValue("@dni", inpcedulaID.Value)
         Dim dtCliente As DataTable = New DataTable()
-        strdngCliente.Fill(dtCliente)
+        sqlDaCliente.Fill(dtCliente)
         If dtCliente.Rows.Count > 0 Then
             Session.Add("bitLogin_clnt", True)
             Session.Add("user_idCliente_clnt", dtCliente.Rows(0).Item(0))
