@@ -26,12 +26,12 @@ Public Class regservpax
 
         Dim sqlDaConsulta = New SqlDataAdapter(string_consulta, ConfigurationManager.ConnectionStrings("FuerzadeVenta").ConnectionString)
         sqlDaConsulta.SelectCommand.Parameters.AddWithValue("@id_cliente", Session("user_idCliente_clnt").ToString)
-        Dim dtConsultaa = New DataTable
+        Dim dtConsulta = New DataTable
         Try
-            sqlDaConsulta.Fill(dtConsultaa)
+            sqlDaConsulta.Fill(dtConsulta)
 
-            If dtConsultaa.Rows.Count > 0 Then
-                lstServQvID.DataSource = dtConsultaa
+            If dtConsulta.Rows.Count > 0 Then
+                lstServQvID.DataSource = dtConsulta
                 lstServQvID.DataMember = "dbo.Fv_ServQv_ServiciosxCliente"
                 lstServQvID.DataValueField = "id"
                 lstServQvID.DataTextField = "str_nombre"
@@ -39,13 +39,13 @@ Public Class regservpax
                 lstServQvID.Items.Insert(0, "Seleccione el Servicio disponible")
 
             Else
-                dtConsultaa = Nothing
+                dtConsulta = Nothing
                 lstServQvID.SelectedValue = Nothing
 
             End If
 
         Catch ex As Exception
-            dtConsultaa = Nothing
+            dtConsulta = Nothing
             lstServQvID.SelectedValue = Nothing
             dv_errorID.Visible = True
             lbl_errorID.Text = "Hubo un error en la consulta. Contacte al administrador del sistema."
