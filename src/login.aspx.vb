@@ -38,7 +38,7 @@ Partial Public Class login
                 End If
 
                 Session.Add("bitLogin", True)
-                Session.Add("User_CI", inpcedulaID.Value.ToString)
+                Session.Add("User_CI", inpcedulaID.Value)
                 Session.Add("user_nombre", strNombreUser)
                 Session.Add("user_correo", strCorreoUser)
                 Response.Redirect("dashboard.aspx")

@@ -205,13 +205,13 @@ Public Class regservicio
                     lbl_errorID.Text = "La cantidad registrada no puede ser negativa."
                     Exit Sub
                 End If
-                If CInt(inpCantID.Value) > restante Then
+                If cantidad > restante Then
                     dv_regOkID.Visible = False
                     dv_errorID.Visible = True
                     lbl_errorID.Text = "La cantidad registrada no puede ser mayor al total restante del servicio. Restante: " + CStr(restante)
                     Exit Sub
                 End If
-                serviciosnuevos = restante - CInt(inpCantID.Value)
+                serviciosnuevos = restante - cantidad
                 sqlQueryUpdate = "insert into dbo.Fv_ServQv_ServiciosxCliente(" + _
                     "id_servicio," + _
                     "id_cliente," + _
